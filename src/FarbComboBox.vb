@@ -353,7 +353,23 @@ Public Class FarbComboBox
         End Get
 
         Set(ByVal Value As System.Drawing.Color)
-
+            ' The positions are tried on a spare control holding the same entries, so the getter
+            ' stays the only map from position to color and this control's index changes once.
+            Dim i As Integer
+            Dim found As Integer = -1
+            Using spare As New FarbComboBox
+                For Each entry As Object In Items
+                    spare.Items.Add(entry)
+                Next
+                For i = 0 To spare.Items.Count - 1
+                    spare.SelectedIndex = i
+                    If spare.SelectedColor = Value Then
+                        found = i
+                        Exit For
+                    End If
+                Next i
+            End Using
+            SelectedIndex = found
         End Set
 
     End Property
